@@ -11,6 +11,7 @@ Partial Public Class MainPage
     ''' </summary>
     Public Sub New()
         InitializeComponent()
+        Me.LayoutRoot.DataContext = New DataViewModel
     End Sub
 
 End Class
