@@ -29,6 +29,7 @@ Public Class DataItemCollection
         For Each item As DataItem In Me
             item.ClearOwner()
             RemoveHandler item.PropertyChanged, AddressOf OnItemPropertyChanged
+            RemoveCheckedItem(item)
         Next
         MyBase.ClearItems()
     End Sub
@@ -37,19 +38,36 @@ Public Class DataItemCollection
         MyBase.InsertItem(index, item)
         item.SetOwner(Me)
         AddHandler item.PropertyChanged, AddressOf OnItemPropertyChanged
+        If item.IsChecked Then OnItemPropertyChanged(item, New PropertyChangedEventArgs("IsChecked"))
     End Sub
 
     Protected Overrides Sub RemoveItem(index As Integer)
         ' Unhook before the base removal, while the index still refers to the leaving item.
         Me(index).ClearOwner()
         RemoveHandler Me(index).PropertyChanged, AddressOf OnItemPropertyChanged
+        RemoveCheckedItem(Me(index))
         MyBase.RemoveItem(index)
     End Sub
 
     Protected Overrides Sub SetItem(index As Integer, item As DataItem)
+        ' The replaced item leaves as in RemoveItem, unhooked while the index still refers to it.
+        Me(index).ClearOwner()
+        RemoveHandler Me(index).PropertyChanged, AddressOf OnItemPropertyChanged
+        RemoveCheckedItem(Me(index))
         MyBase.SetItem(index, item)
         item.SetOwner(Me)
         AddHandler item.PropertyChanged, AddressOf OnItemPropertyChanged
+        If item.IsChecked Then OnItemPropertyChanged(item, New PropertyChangedEventArgs("IsChecked"))
+    End Sub
+
+    ''' <summary>
+    ''' Drops an item that leaves the collection from CheckedItems, raising "CheckedItems" if it was
+    ''' there.
+    ''' </summary>
+    Private Sub RemoveCheckedItem(item As DataItem)
+        If m_checkedItems IsNot Nothing AndAlso Me.CheckedItems.Remove(item) Then
+            OnPropertyChanged(New PropertyChangedEventArgs("CheckedItems"))
+        End If
     End Sub
 
     Private Sub OnItemPropertyChanged(sender As Object, e As PropertyChangedEventArgs)
