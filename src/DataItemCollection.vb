@@ -27,9 +27,7 @@ Public Class DataItemCollection
     ''' </summary>
     Protected Overrides Sub ClearItems()
         For Each item As DataItem In Me
-            item.ClearOwner()
-            RemoveHandler item.PropertyChanged, AddressOf OnItemPropertyChanged
-            RemoveCheckedItem(item)
+            ReleaseItem(item)
         Next
         MyBase.ClearItems()
     End Sub
@@ -43,17 +41,13 @@ Public Class DataItemCollection
 
     Protected Overrides Sub RemoveItem(index As Integer)
         ' Unhook before the base removal, while the index still refers to the leaving item.
-        Me(index).ClearOwner()
-        RemoveHandler Me(index).PropertyChanged, AddressOf OnItemPropertyChanged
-        RemoveCheckedItem(Me(index))
+        ReleaseItem(Me(index))
         MyBase.RemoveItem(index)
     End Sub
 
     Protected Overrides Sub SetItem(index As Integer, item As DataItem)
         ' The replaced item leaves as in RemoveItem, unhooked while the index still refers to it.
-        Me(index).ClearOwner()
-        RemoveHandler Me(index).PropertyChanged, AddressOf OnItemPropertyChanged
-        RemoveCheckedItem(Me(index))
+        ReleaseItem(Me(index))
         MyBase.SetItem(index, item)
         item.SetOwner(Me)
         AddHandler item.PropertyChanged, AddressOf OnItemPropertyChanged
@@ -61,10 +55,12 @@ Public Class DataItemCollection
     End Sub
 
     ''' <summary>
-    ''' Drops an item that leaves the collection from CheckedItems, raising "CheckedItems" if it was
-    ''' there.
+    ''' Unhooks an item that leaves the collection: clears its Owner, stops watching it and drops it
+    ''' from CheckedItems, raising "CheckedItems" if it was there.
     ''' </summary>
-    Private Sub RemoveCheckedItem(item As DataItem)
+    Private Sub ReleaseItem(item As DataItem)
+        item.ClearOwner()
+        RemoveHandler item.PropertyChanged, AddressOf OnItemPropertyChanged
         If m_checkedItems IsNot Nothing AndAlso Me.CheckedItems.Remove(item) Then
             OnPropertyChanged(New PropertyChangedEventArgs("CheckedItems"))
         End If
